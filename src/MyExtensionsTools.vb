@@ -436,29 +436,30 @@ Public Module ExtenInteger
     ''' Keeps only ASCII digits 0-9, so "NT$-1,234.50" becomes "123450". Regex.Replace throws
     ''' ArgumentNullException on a null value.
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension()> _
     Function RemoveNonNumericCharacters(value As String) As String
         Return Regex.Replace(value, "[^0-9]", "")
     End Function
 
+    <System.Runtime.CompilerServices.Extension()> _
     Function RemoveNonNumericCharacters(value As String, allowPeriod As Boolean) As Object
         If Not allowPeriod Then Return RemoveNonNumericCharacters(value)
-        ' Inside a character class "|" and "^" are literal characters, so this keeps digits,
-        ' ".", "-", "|" and "^". Example: "NT$-1,234.50" becomes "-1234.50".
-        Return Regex.Replace(value, "[^0-9|^.|^-]", "")
+        ' Keeps digits, "." and "-". Example: "NT$-1,234.50" becomes "-1234.50".
+        Return Regex.Replace(value, "[^0-9.-]", "")
     End Function
 
+    <System.Runtime.CompilerServices.Extension()> _
     Function RemoveNonNumericCharacters(value As String, allowPeriod As Boolean, allowComma As Boolean) As Object
         ' Both flags are tested first. The period-only case reuses the two-argument overload,
         ' so it also keeps "-".
         If allowComma And allowPeriod Then
-            ' Keeps digits, ".", ",", "|" and "^" but drops "-", so "NT$-1,234.50" becomes
-            ' "1,234.50".
-            Return Regex.Replace(value, "[^0-9|^.|^,]", "")
+            ' Keeps digits, "." and "," but drops "-", so "NT$-1,234.50" becomes "1,234.50".
+            Return Regex.Replace(value, "[^0-9.,]", "")
         ElseIf allowPeriod And (Not allowComma) Then
             Return RemoveNonNumericCharacters(value, True)
         ElseIf allowComma And (Not allowPeriod) Then
-            ' Keeps digits, ",", "|" and "^", so "NT$-1,234.50" becomes "1,23450".
-            Return Regex.Replace(value, "[^0-9|^,]", "")
+            ' Keeps digits and ",", so "NT$-1,234.50" becomes "1,23450".
+            Return Regex.Replace(value, "[^0-9,]", "")
         Else
             Return RemoveNonNumericCharacters(value)
         End If
