@@ -64,8 +64,7 @@ Public Module ExtenCookie
     ''' </summary>
     ''' <param name="obj"></param>
     ''' <returns>Chaine Json</returns>
-    ''' <remarks></remarks>
-    <Runtime.CompilerServices.Extension()> _
+    ''' <remarks>obj.ToMyJson() is ExtenJSON.ToMyJson, which writes the same text.</remarks>
     Public Function ToMyJson(obj As Object) As String
         ' Nothing becomes an empty string rather than "null", and ToMyFromJson reads that back as
         ' the default of T.

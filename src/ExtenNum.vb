@@ -14,10 +14,9 @@ Public Module ExtenNum
     <Extension()> _
     Public Function ToMyNumberNonFormat(parVal As String) As String
         If String.IsNullOrEmpty(parVal) Then Return ""
-        ' Inside the brackets, "|" and "^" are literal characters. Digits, minus signs, dots, "|"
-        ' and "^" are kept wherever they occur, so "T12.5kg-3" gives "12.5-3", which is not one
-        ' number.
-        Return System.Text.RegularExpressions.Regex.Replace(parVal, "[^-|^0-9|^.]", "")
+        ' Digits, minus signs and dots are kept wherever they occur, so "T12.5kg-3" gives
+        ' "12.5-3", which is not one number.
+        Return System.Text.RegularExpressions.Regex.Replace(parVal, "[^-0-9.]", "")
     End Function
 
     ''' <summary>
@@ -169,13 +168,11 @@ Public Module ExtenNum
         If parNum Is Nothing Then Return Decimal.Zero
         If String.IsNullOrEmpty(parNum.ToString) Then Return 0 '主要用來檢查 省得都要自己寫
 
-        Dim intDefault As Integer = 0
+        Dim intDefault As Decimal = 0
         parNum = parNum.ToString.RemoveNonNumericCharacters(True)
-        ' The parsed Decimal is copied back into the Integer intDefault, so the fraction is
-        ' rounded half to even. For example, 2.5 gives 2 and 3.5 gives 4. Values beyond the
-        ' Integer range throw OverflowException.
+        ' The fraction is rounded half away from zero: 2.5 gives 3 and -2.5 gives -3.
         Decimal.TryParse(parNum, intDefault) '四捨五入
-        Return intDefault
+        Return Math.Round(intDefault, MidpointRounding.AwayFromZero)
     End Function
 
     ''' <summary>
@@ -186,12 +183,11 @@ Public Module ExtenNum
         If parNum Is Nothing Then Return Decimal.Zero
         If String.IsNullOrEmpty(parNum.ToString) Then Return 0 '主要用來檢查 省得都要自己寫
 
-        Dim intDefault As Integer = 0
+        Dim intDefault As Decimal = 0
         parNum = parNum.ToString.RemoveNonNumericCharacters(True)
-        ' The same Integer copy-back applies as in the Object overload: the fraction is rounded
-        ' half to even, and only the Integer range is allowed.
+        ' As in the Object overload, the fraction is rounded half away from zero.
         Decimal.TryParse(parNum, intDefault) '四捨五入
-        Return intDefault
+        Return Math.Round(intDefault, MidpointRounding.AwayFromZero)
     End Function
 
 

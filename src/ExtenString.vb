@@ -10,8 +10,8 @@ Public Module ExtenString
     ''' <param name="parObj">要轉換的東西</param>
     <Extension()> _
     Public Function ToMyString(parObj As Object) As String
-        ' Late-bound <> treats an empty string as equal to Nothing, so both return "".
-        If (parObj <> Nothing) Then
+        ' Only Nothing is guarded; an empty string gives "" through its own ToString.
+        If parObj IsNot Nothing Then
             Return parObj.ToString()
         Else
             Return ""
@@ -168,8 +168,9 @@ Public Module ExtenString
     ''' 說明:讀檔案
     ''' </summary>
     <Extension()> _
-    Public Function ToMyLoadFromFile(ByVal Expression As String, ByVal Filename As String) As Exception
-        ' Errors are returned instead of thrown. Nothing means success.
+    Public Function ToMyLoadFromFile(ByRef Expression As String, ByVal Filename As String) As Exception
+        ' Errors are returned instead of thrown. Nothing means success, and the text is left in the
+        ' caller's Expression.
         Try
             ' Encoding.Default is the machine's ANSI code page, the same one ToMySaveToFile writes
             ' with.
@@ -225,9 +226,8 @@ Public Module ExtenString
     ''' </summary>
     <Extension()> _
     Public Function ToMyTrim(parVal As String)
-        Dim Characters() As Char = {vbBack, vbCr, vbCrLf, vbFormFeed, vbLf, vbNewLine, vbNullChar, vbNullString, vbTab, vbVerticalTab}
-        ' Only the listed control characters are trimmed, and only at the ends. Ordinary spaces
-        ' are not in the list and remain.
+        Dim Characters() As Char = {" ", vbBack, vbCr, vbCrLf, vbFormFeed, vbLf, vbNewLine, vbNullChar, vbNullString, vbTab, vbVerticalTab}
+        ' Only spaces and the listed control characters are trimmed, and only at the ends.
         Return parVal.Trim(Characters)
     End Function
 
