@@ -117,10 +117,10 @@ Public Module ExtenDate
     <System.Runtime.CompilerServices.Extension()> _
     Public Function ToMyChineseDate(ByVal parDate As DateTime, ByVal parSplitSymbol As DateSplitSymbol) As String
         Dim xReturnValue As String = ""
-        ' A DateTime always passes IsDate. Its ToString follows the current culture, and the
-        ' string overload reads the first field as the year.
+        ' A DateTime always passes IsDate. It is written as yyyy-MM-dd, so the string overload
+        ' reads the year first under any culture.
         If IsDate(parDate) Then
-            xReturnValue = ToMyChineseDate(parDate.ToString, parSplitSymbol)
+            xReturnValue = ToMyChineseDate(Format(parDate, "yyyy-MM-dd"), parSplitSymbol)
         Else
             xReturnValue = ""
         End If
@@ -133,7 +133,7 @@ Public Module ExtenDate
     Public Function ToMyChineseDate(ByVal parDate As DateTime) As String
         Dim xReturnValue As String = ""
         If IsDate(parDate) Then
-            xReturnValue = ToMyChineseDate(parDate.ToString, DateSplitSymbol.Slash)
+            xReturnValue = ToMyChineseDate(Format(parDate, "yyyy-MM-dd"), DateSplitSymbol.Slash)
         Else
             xReturnValue = ""
         End If
@@ -182,7 +182,7 @@ Public Module ExtenDate
             parDate &= xTime
 
             If IsDate(parDate) Then
-                parDate = Format(parDate, "yyyy/MM/dd HH:mm:ss")
+                parDate = Format(CDate(parDate), "yyyy/MM/dd HH:mm:ss")
                 xSplit = parDate.Split(" ")
                 parDate = xSplit(0)
 
@@ -204,19 +204,18 @@ Public Module ExtenDate
                     If xSplit.Length > 1 Then
                         Select Case parSplitSymbol
                             Case DateSplitSymbol.Chinese
-                                xTime = Format(xSplit(1), "HH時mm分ss秒")
+                                xTime = Format(CDate(xSplit(1)), "HH時mm分ss秒")
                             Case DateSplitSymbol.Dash
-                                xTime = Format(xSplit(1), "HH-mm-ss")
+                                xTime = Format(CDate(xSplit(1)), "HH-mm-ss")
                             Case DateSplitSymbol.Period
-                                xTime = Format(xSplit(1), "HH.mm.ss")
+                                xTime = Format(CDate(xSplit(1)), "HH.mm.ss")
                             Case DateSplitSymbol.Slash
-                                xTime = Format(xSplit(1), "HH:mm:ss")
+                                xTime = Format(CDate(xSplit(1)), "HH:mm:ss")
                             Case DateSplitSymbol.None
-                                xTime = Format(xSplit(1), "HHmmss")
+                                xTime = Format(CDate(xSplit(1)), "HHmmss")
                         End Select
                     End If
-                    ' A space is always appended, so a date with no time part ends with a
-                    ' trailing space.
+                    ' The time, 00:00:00 when none was given, is appended after a single space.
                     xReturnValue &= " " & xTime
                 Catch ex As Exception
                     Return ""
@@ -279,7 +278,6 @@ Public Module ExtenDate
                 Else
                     ' Compact form: 6 characters are read as YYMMDD (991225 gives 2010/12/25)
                     ' and 7 as YYYMMDD (1040407 gives 2015/04/07). Other lengths return "".
-                    ' This branch always uses "/", whatever parSplitSymbol asks for.
                     If xReturnValue.Length = 6 Then
                         Dim strYear As String = Left(xReturnValue, 2)
                         Dim strMonth As String = Mid(xReturnValue, 3, 2)
@@ -292,8 +290,9 @@ Public Module ExtenDate
                         xYear = (Val(strYear) + 1911) & "/" & strMonth & "/" & strDay
                     End If
                     If xYear <> "" Then
-                        ' Impossible dates such as month 13 return "" here.
-                        If IsDate(xYear) = False Then xYear = ""
+                        ' Impossible dates such as month 13 return "" here; a real date is
+                        ' written again with parSplitSymbol.
+                        If IsDate(xYear) = False Then xYear = "" Else xYear = ToMyWesternDate(xYear, parSplitSymbol)
                     End If
                 End If
             Catch ex As Exception
@@ -312,9 +311,9 @@ Public Module ExtenDate
     Public Function ToMyWesternDate(ByVal parDate As DateTime, ByVal parSplitSymbol As DateSplitSymbol) As String
         Dim xReturnValue As String = ""
         If IsDate(parDate) Then
-            ' When the culture's string starts with a four-digit year, the >1000 rule keeps
-            ' that year and only the separators change.
-            xReturnValue = ToMyWesternDate(parDate.ToString, parSplitSymbol)
+            ' Written as yyyy-MM-dd under any culture, the >1000 rule keeps that year and only
+            ' the separators change.
+            xReturnValue = ToMyWesternDate(Format(parDate, "yyyy-MM-dd"), parSplitSymbol)
         Else
             xReturnValue = ""
         End If
@@ -327,7 +326,7 @@ Public Module ExtenDate
     Public Function ToMyWesternDate(ByVal parDate As DateTime) As String
         Dim xReturnValue As String = ""
         If IsDate(parDate) Then
-            xReturnValue = ToMyWesternDate(parDate.ToString, DateSplitSymbol.Slash)
+            xReturnValue = ToMyWesternDate(Format(parDate, "yyyy-MM-dd"), DateSplitSymbol.Slash)
         Else
             xReturnValue = ""
         End If
@@ -368,17 +367,19 @@ Public Module ExtenDate
                         ' caught and returns "".
                         xTime = Format(CDate(parDate), "HH:mm:ss")
                         xDate = Format(CDate(parDate), "yyyy/MM/dd")
-                        xVals(0) = Val(xVals(0)) - 1911
                     Else
                         xDate = Val(xVals(0)) + 1911
                         For i As Integer = 1 To UBound(xVals)
                             xDate &= "/" & xVals(i)
                         Next
-                        xDate = Format(CDate(parDate), "yyyy/MM/dd")
-                        xTime = Format(CDate(parDate), "HH:mm:ss")
+                        xTime = Format(CDate(xDate), "HH:mm:ss")
+                        xDate = Format(CDate(xDate), "yyyy/MM/dd")
                     End If
 
+                    ' xDate is Gregorian: its year is reduced to ROC, so the +1911 below gives it
+                    ' back.
                     xVals = xDate.Split("/")
+                    xVals(0) = Val(xVals(0)) - 1911
                     If IsNumeric(xVals(0)) Then
                         Select Case parSplitSymbol
                             Case DateSplitSymbol.Chinese
@@ -404,15 +405,16 @@ Public Module ExtenDate
                     If xDateSplit(0).Length = 6 Then
                         Dim strYear As String = Left(xReturnValue, 2)
                         Dim strMonth As String = Mid(xReturnValue, 3, 2)
-                        Dim strDay As String = Right(xReturnValue, 2)
+                        Dim strDay As String = Right(xDateSplit(0), 2)
                         xYear = (Val(strYear) + 1911) & "/" & strMonth & "/" & strDay
                     ElseIf xDateSplit(0).Length = 7 Then
                         Dim strYear As String = Left(xReturnValue, 3)
                         Dim strMonth As String = Mid(xReturnValue, 4, 2)
-                        Dim strDay As String = Right(xReturnValue, 2)
+                        Dim strDay As String = Right(xDateSplit(0), 2)
                         xYear = (Val(strYear) + 1911) & "/" & strMonth & "/" & strDay
                     End If
-                    If xYear <> "" AndAlso IsDate(xYear) = False Then xYear = ""
+                    ' A real date is written again with parSplitSymbol, and with the time given.
+                    If xYear <> "" AndAlso IsDate(xYear) Then xYear = ToMyWesternDateTime(xYear & Mid(parDate, xDateSplit(0).Length + 1), parSplitSymbol) Else xYear = ""
                 End If
             Catch ex As Exception
                 Return ""
