@@ -7,6 +7,9 @@ Public Class ExtenDateTests
 
     Private ReadOnly tuesday As New Date(2026, 12, 15)
 
+    ' The invariant, an English and the Taiwanese culture.
+    Public Shared ReadOnly Property Cultures As New TheoryData(Of String) From {"", "en-US", "zh-TW"}
+
     ' Runs a check under the given culture and puts the thread's own culture back.
     Private Shared Sub InCulture(culture As String, check As Action)
         Dim saved As CultureInfo = Thread.CurrentThread.CurrentCulture
@@ -39,9 +42,7 @@ Public Class ExtenDateTests
     End Sub
 
     <Theory>
-    <InlineData("")>
-    <InlineData("en-US")>
-    <InlineData("zh-TW")>
+    <MemberData(NameOf(Cultures))>
     Public Sub ToMyChineseDate_WritesTheRocDate(culture As String)
         InCulture(culture,
             Sub()
@@ -55,9 +56,7 @@ Public Class ExtenDateTests
     End Sub
 
     <Theory>
-    <InlineData("")>
-    <InlineData("en-US")>
-    <InlineData("zh-TW")>
+    <MemberData(NameOf(Cultures))>
     Public Sub ToMyChineseDateTime_WritesTheRocDateAndTime(culture As String)
         InCulture(culture,
             Sub()
@@ -68,9 +67,7 @@ Public Class ExtenDateTests
     End Sub
 
     <Theory>
-    <InlineData("")>
-    <InlineData("en-US")>
-    <InlineData("zh-TW")>
+    <MemberData(NameOf(Cultures))>
     Public Sub ToMyWesternDate_WritesTheGregorianDate(culture As String)
         InCulture(culture,
             Sub()
@@ -85,9 +82,7 @@ Public Class ExtenDateTests
     End Sub
 
     <Theory>
-    <InlineData("")>
-    <InlineData("en-US")>
-    <InlineData("zh-TW")>
+    <MemberData(NameOf(Cultures))>
     Public Sub ToMyWesternDateTime_WritesTheGregorianDateAndTime(culture As String)
         InCulture(culture,
             Sub()
