@@ -98,9 +98,9 @@ Public Module ExtenDataTable
         ' The instance is made only to read the property list.
         Dim entityProps = New T().GetType().GetProperties()
 
-        ' A property is copied only if a column has its exact name and some column has its type,
-        ' with Nullable(Of X) taken as X. This query runs again for each row.
-        Dim props = From ppt In entityProps Where dtColumns.[Select](Function(col) col.ColumnName).Contains(ppt.Name) And dtColumns.[Select](Function(col) col.DataType).Contains(If(Nullable.GetUnderlyingType(ppt.PropertyType), ppt.PropertyType)) Select ppt
+        ' A property is copied only if the column with its exact name has its type, with
+        ' Nullable(Of X) taken as X. This query runs again for each row.
+        Dim props = From ppt In entityProps Where dtColumns.Any(Function(col) col.ColumnName = ppt.Name And col.DataType Is If(Nullable.GetUnderlyingType(ppt.PropertyType), ppt.PropertyType)) Select ppt
         Dim lst As New List(Of T)()
         For Each row As DataRow In dt.Rows
             Dim item As New T
@@ -130,7 +130,7 @@ Public Module ExtenDataTable
         Dim dt As New DataTable
         With dt
             dt.TableName = "MyDict"
-            .Columns.AddRange(New DataColumn() {New DataColumn("Key", Type.GetType(keyType.ToString)), New DataColumn("Value", Type.GetType(valueType.ToString))})
+            .Columns.AddRange(New DataColumn() {New DataColumn("Key", keyType), New DataColumn("Value", valueType)})
 
             ' A non-generic IDictionary enumerates DictionaryEntry, so this works for any key and
             ' value type.

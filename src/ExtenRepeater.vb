@@ -8,17 +8,17 @@ Public Module ExtenRepeater
     <Extension()> _
     Public Function FindControlInHeader(Of parCtrl As Control)(ByVal parRepeater As Repeater, parCtrlName As String) As parCtrl
         ' SingleOrDefault throws if several items are headers. It gives Nothing when there is no
-        ' header template, and FindControl on Nothing then throws NullReferenceException.
+        ' header template, and the result is then Nothing.
         Dim reItem As RepeaterItem = (From item In parRepeater.Controls.Cast(Of RepeaterItem) Where (item.ItemType = ListItemType.Header)).SingleOrDefault
         ' TryCast yields Nothing when the name is missing or the control is not a parCtrl.
-        Dim result As parCtrl = TryCast(reItem.FindControl(parCtrlName), parCtrl)
+        Dim result As parCtrl = TryCast(reItem?.FindControl(parCtrlName), parCtrl)
         Return result
     End Function
 
     <Extension()> _
     Public Function FindControlInFooter(Of parCtrl As Control)(ByVal parRepeater As Repeater, parCtrlName As String) As parCtrl
         Dim reItem As RepeaterItem = (From item In parRepeater.Controls.Cast(Of RepeaterItem) Where (item.ItemType = ListItemType.Footer)).SingleOrDefault
-        Dim result As parCtrl = TryCast(reItem.FindControl(parCtrlName), parCtrl)
+        Dim result As parCtrl = TryCast(reItem?.FindControl(parCtrlName), parCtrl)
         Return result
     End Function
 
@@ -27,8 +27,8 @@ Public Module ExtenRepeater
     ''' </summary>
     <Extension()> _
     Public Function FindControlInHeader(ByVal parRepeater As Repeater, parCtrlName As String) As Control
-        ' Assumes the header is the first child. Without a header template, Controls(0) is the
-        ' first data item.
+        ' The header is the first child. Without a header template there is none.
+        If parRepeater.HeaderTemplate Is Nothing Then Return Nothing
         Return parRepeater.Controls(0).Controls(0).FindControl(parCtrlName)
     End Function
 
@@ -37,6 +37,7 @@ Public Module ExtenRepeater
     ''' </summary>
     <Extension()> _
     Public Function FindControlInFooter(ByVal parRepeater As Repeater, parCtrlName As String) As Control
+        If parRepeater.FooterTemplate Is Nothing Then Return Nothing
         Return parRepeater.Controls(parRepeater.Controls.Count - 1).Controls(0).FindControl(parCtrlName)
     End Function
 

@@ -210,10 +210,9 @@ Public Module ExtenString
     Public Function ToMyExtract(ByVal value As String, strStart As String, strEnd As String) As String
         If Not String.IsNullOrEmpty(value) Then
             Dim intBegPos As Integer = value.IndexOf(strStart)
-            Dim intEndPos As Integer = value.IndexOf(strEnd)
-            ' The end is searched from the start of value, not after strStart. The result keeps
-            ' strStart and drops strEnd, so "[ab]" with "[" and "]" gives "[ab". A missing marker,
-            ' or an end before the start, throws.
+            Dim intEndPos As Integer = value.IndexOf(strEnd, intBegPos)
+            ' The end is searched from strStart on. The result keeps strStart and drops strEnd,
+            ' so "[ab]" with "[" and "]" gives "[ab". A missing marker throws.
             Return value.Substring(intBegPos, intEndPos - intBegPos)
         Else
             Return value

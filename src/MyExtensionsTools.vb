@@ -71,11 +71,9 @@ Public Module ExtenDate
             ' which the loop below drops.
             parDate = parDate.Replace("-", "/").Replace(".", "/").Replace("年", "/").Replace("月", "/").Replace("日", "/")
             Dim parVal() As String = parDate.Split("/")
-            ' The text is compared as a number. A first field below 1911 is taken as an ROC
-            ' year and shifted, so "104/4/7" becomes "2015/4/7". This comparison sits outside
-            ' the Try, so a non-numeric first field raises an exception rather than returning
-            ' "".
-            If parVal(0) < 1911 Then
+            ' A numeric first field below 1911 is taken as an ROC year and shifted, so
+            ' "104/4/7" becomes "2015/4/7". Other text is left to IsDate below.
+            If IsNumeric(parVal(0)) AndAlso parVal(0) < 1911 Then
                 parVal(0) = parVal(0) + 1911
             End If
             parDate = ""
@@ -164,7 +162,7 @@ Public Module ExtenDate
             Dim xSplit() As String = parDate.Split(" ")
             Dim xVals() As String = xSplit(0).Split("/")
 
-            If xVals(0) < 1911 Then
+            If IsNumeric(xVals(0)) AndAlso xVals(0) < 1911 Then
                 xVals(0) = xVals(0) + 1911
             End If
             parDate = ""
@@ -352,9 +350,9 @@ Public Module ExtenDate
         Dim xDate As String = ""
         Dim xTime As String = ""
         Dim xYear As String = ""
-        ' Null or empty input returns "".
+        ' Null or empty input returns "". 日 is dropped, so "104年4月7日 10:00" reads as "104/4/7 10:00".
         If Not String.IsNullOrEmpty(parDate) Then
-            xReturnValue = Replace(parDate, ".", "/").Replace("-", "/").Replace("年", "/").Replace("月", "/").Replace("日", "/")
+            xReturnValue = Replace(parDate, ".", "/").Replace("-", "/").Replace("年", "/").Replace("月", "/").Replace("日", "")
             If xReturnValue = "" Then
                 Return ""
             End If

@@ -52,6 +52,11 @@ Public Class ExtenDataTableTests
         Assert.Equal(3, list(0).Age)
         Assert.Null(list(1).Name)
         Assert.Equal(0, list(1).Age)
+        Dim mixed As New DataTable
+        mixed.Columns.Add("Age", GetType(String))
+        mixed.Columns.Add("Count", GetType(Integer))
+        mixed.Rows.Add("three", 3)
+        Assert.Equal(0, mixed.CopyToEntityList(Of Person)().Single().Age)
     End Sub
 
     <Fact>
@@ -61,6 +66,8 @@ Public Class ExtenDataTableTests
         Assert.Equal(GetType(String), dt.Columns("Key").DataType)
         Assert.Equal(GetType(Integer), dt.Columns("Value").DataType)
         Assert.Equal(2, dt.Rows.Count)
+        Dim people = New Dictionary(Of String, Person) From {{"a", New Person}}.ToDatatable()
+        Assert.Equal(GetType(Person), people.Columns("Value").DataType)
     End Sub
 
 End Class

@@ -90,6 +90,7 @@ Public Class ExtenDateTests
                 Assert.Equal("2015-04-07 13:05:09", "2015/04/07 13:05:09".ToMyWesternDateTime(DateSplitSymbol.Dash))
                 Assert.Equal("2015/04/07 13:05:09", "1040407 13:05:09".ToMyWesternDateTime(DateSplitSymbol.Slash))
                 Assert.Equal("2010-12-25 00:00:00", "991225".ToMyWesternDateTime(DateSplitSymbol.Dash))
+                Assert.Equal("2015/04/07 10:00:00", "104年4月7日 10:00".ToMyWesternDateTime(DateSplitSymbol.Slash))
                 Assert.Equal("", "".ToMyWesternDateTime(DateSplitSymbol.Slash))
             End Sub)
     End Sub

@@ -8,6 +8,7 @@ Public Class ExtenStringTests
         Assert.Equal("0", ExtenString.ToMyString(CObj(0)))
         Assert.Equal("False", ExtenString.ToMyString(CObj(False)))
         Assert.Equal("12", ExtenString.ToMyString(CObj(12)))
+        Assert.Equal("System.Object", ExtenString.ToMyString(New Object()))
         Assert.Equal("", ExtenString.ToMyString(CObj(Nothing)))
         Assert.Equal("", CStr(Nothing).ToMyString())
         Assert.Equal("", "".ToMyString())
@@ -65,6 +66,7 @@ Public Class ExtenStringTests
     Public Sub ToMyExtract_KeepsTheStartMarker()
         Assert.Equal("11AC1AA9D55752", "CC22D11AC1AA9D55752C7A36C9A1EE02".ToMyExtract("11", "C7"))
         Assert.Equal("", "".ToMyExtract("11", "C7"))
+        Assert.Equal("11z", "C7x11zC7".ToMyExtract("11", "C7"))
     End Sub
 
     <Fact>
