@@ -4,11 +4,6 @@ Imports Xunit
 
 Public Class ExtenCookieTests
 
-    Public Class Person
-        Public Property Name As String
-        Public Property Age As Integer
-    End Class
-
     Private Const annJson As String = "{""Name"":""Ann"",""Age"":3}"
 
     ' A current request, as ASP.NET gives one, with the response that the cookies go to.

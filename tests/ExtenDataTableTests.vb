@@ -1,12 +1,13 @@
 Imports System.Data
 Imports Xunit
 
-Public Class ExtenDataTableTests
+' The entity that the DataTable and JSON tests copy into.
+Public Class Person
+    Public Property Name As String
+    Public Property Age As Integer
+End Class
 
-    Public Class Person
-        Public Property Name As String
-        Public Property Age As Integer
-    End Class
+Public Class ExtenDataTableTests
 
     Private Shared Function People(ParamArray rows As Object()()) As DataTable
         Dim dt As New DataTable
