@@ -156,8 +156,8 @@ Public Module ExtenString
     <Extension()> _
     Public Function ToMyIsEmail(text As String) As Boolean
         Dim pattern As String = "\S+@\S+\.\S+"
-        Dim r As New Regex(Pattern, RegexOptions.Compiled)
-        If r.IsMatch(Text) Then
+        Dim r As New Regex(pattern, RegexOptions.Compiled)
+        If r.IsMatch(text) Then
             Return True
         Else
             Return False
