@@ -34,14 +34,14 @@ Public Module ExtenDate
     Public Function GetLast(ByVal dt As DateTime, ByVal dayOfWeek As DayOfWeek) As DateTime
         ' The result is always 1 to 7 days back, and the same weekday gives 7 days earlier.
         ' Example: from Sunday(0) to Monday(1) is 7 - 1 + 0 = 6 days back.
-        Dim x As Integer = 0
+        Dim intInterval As Integer = 0
         If dt.DayOfWeek > dayOfWeek Then
-            x = dt.DayOfWeek - dayOfWeek
+            intInterval = dt.DayOfWeek - dayOfWeek
         Else
-            x = 7 - dayOfWeek + dt.DayOfWeek
+            intInterval = 7 - dayOfWeek + dt.DayOfWeek
         End If
 
-        Return dt.AddDays(x * -1)
+        Return dt.AddDays(intInterval * -1)
     End Function
 
 
