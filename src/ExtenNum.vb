@@ -122,12 +122,12 @@ Public Module ExtenNum
     Public Function ToMyDouble(parNum As String) As Double
         If String.IsNullOrEmpty(parNum) Then Return 0 '主要用來檢查 省得都要自己寫
 
-        Dim intDefault As Double = 0
+        Dim dblDefault As Double = 0
         parNum = parNum.ToString.RemoveNonNumericCharacters(True)
         ' TryParse leaves 0 on failure, so text that cannot be parsed returns 0 instead of
         ' throwing.
-        Double.TryParse(parNum, intDefault)
-        Return intDefault
+        Double.TryParse(parNum, dblDefault)
+        Return dblDefault
     End Function
 
     ''' <summary>
@@ -168,11 +168,11 @@ Public Module ExtenNum
         If parNum Is Nothing Then Return Decimal.Zero
         If String.IsNullOrEmpty(parNum.ToString) Then Return 0 '主要用來檢查 省得都要自己寫
 
-        Dim intDefault As Decimal = 0
+        Dim decDefault As Decimal = 0
         parNum = parNum.ToString.RemoveNonNumericCharacters(True)
         ' The fraction is rounded half away from zero: 2.5 gives 3 and -2.5 gives -3.
-        Decimal.TryParse(parNum, intDefault) '四捨五入
-        Return Math.Round(intDefault, MidpointRounding.AwayFromZero)
+        Decimal.TryParse(parNum, decDefault) '四捨五入
+        Return Math.Round(decDefault, MidpointRounding.AwayFromZero)
     End Function
 
     ''' <summary>
@@ -183,11 +183,11 @@ Public Module ExtenNum
         If parNum Is Nothing Then Return Decimal.Zero
         If String.IsNullOrEmpty(parNum.ToString) Then Return 0 '主要用來檢查 省得都要自己寫
 
-        Dim intDefault As Decimal = 0
+        Dim decDefault As Decimal = 0
         parNum = parNum.ToString.RemoveNonNumericCharacters(True)
         ' As in the Object overload, the fraction is rounded half away from zero.
-        Decimal.TryParse(parNum, intDefault) '四捨五入
-        Return Math.Round(intDefault, MidpointRounding.AwayFromZero)
+        Decimal.TryParse(parNum, decDefault) '四捨五入
+        Return Math.Round(decDefault, MidpointRounding.AwayFromZero)
     End Function
 
 
