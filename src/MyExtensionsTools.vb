@@ -249,7 +249,7 @@ Public Module ExtenDate
                     ' A first field above 1000 is taken as Gregorian and reduced to ROC, so
                     ' the +1911 below gives back the same year. Val reads non-numeric text as
                     ' 0.
-                    If Val(String.Concat(xVals(0), "")) > 1000 Then
+                    If Val(xVals(0)) > 1000 Then
                         xVals(0) = Val(xVals(0)) - 1911
                     End If
 
@@ -360,7 +360,7 @@ Public Module ExtenDate
                 If xReturnValue.IndexOf("/") > 0 Then
                     Dim xVals() As String = xReturnValue.Split("/")
 
-                    If Val(String.Concat(xVals(0), "")) > 1000 Then
+                    If Val(xVals(0)) > 1000 Then
                         ' CDate reads the original input, time included. A failing parse is
                         ' caught and returns "".
                         xTime = Format(CDate(parDate), "HH:mm:ss")
