@@ -123,7 +123,7 @@ Public Module ExtenNum
         If String.IsNullOrEmpty(parNum) Then Return 0 '主要用來檢查 省得都要自己寫
 
         Dim dblDefault As Double = 0
-        parNum = parNum.ToString.RemoveNonNumericCharacters(True)
+        parNum = parNum.RemoveNonNumericCharacters(True)
         ' TryParse leaves 0 on failure, so text that cannot be parsed returns 0 instead of
         ' throwing.
         Double.TryParse(parNum, dblDefault)
@@ -139,7 +139,7 @@ Public Module ExtenNum
         If String.IsNullOrEmpty(parNum) Then Return 0 '主要用來檢查 省得都要自己寫
 
         Dim intDefault As Integer = 0
-        parNum = parNum.ToString.RemoveNonNumericCharacters(True)
+        parNum = parNum.RemoveNonNumericCharacters(True)
         Integer.TryParse(parNum, intDefault)
         Return intDefault
     End Function
@@ -181,10 +181,10 @@ Public Module ExtenNum
     <Extension()> _
     Public Function ToMyDecimal(parNum As String) As Decimal
         If parNum Is Nothing Then Return Decimal.Zero
-        If String.IsNullOrEmpty(parNum.ToString) Then Return 0 '主要用來檢查 省得都要自己寫
+        If String.IsNullOrEmpty(parNum) Then Return 0 '主要用來檢查 省得都要自己寫
 
         Dim decDefault As Decimal = 0
-        parNum = parNum.ToString.RemoveNonNumericCharacters(True)
+        parNum = parNum.RemoveNonNumericCharacters(True)
         ' As in the Object overload, the fraction is rounded half away from zero.
         Decimal.TryParse(parNum, decDefault) '四捨五入
         Return Math.Round(decDefault, MidpointRounding.AwayFromZero)

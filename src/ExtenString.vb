@@ -26,7 +26,7 @@ Public Module ExtenString
     <Extension()> _
     Public Function ToMyString(parSring As String) As String
         If (parSring <> Nothing) Then
-            Return parSring.ToString()
+            Return parSring
         Else
             Return ""
         End If

@@ -144,7 +144,7 @@ Public Module ExtenDate
         ' Unlike the two-argument overload, a string that is not a date returns "" here before
         ' any conversion.
         If IsDate(parDate) Then
-            xReturnValue = ToMyChineseDate(parDate.ToString, DateSplitSymbol.Slash)
+            xReturnValue = ToMyChineseDate(parDate, DateSplitSymbol.Slash)
         Else
             xReturnValue = ""
         End If
