@@ -11,15 +11,13 @@ Public Module ExtenRepeater
         ' header template, and the result is then Nothing.
         Dim reItem As RepeaterItem = (From item In parRepeater.Controls.Cast(Of RepeaterItem) Where (item.ItemType = ListItemType.Header)).SingleOrDefault
         ' TryCast yields Nothing when the name is missing or the control is not a parCtrl.
-        Dim result As parCtrl = TryCast(reItem?.FindControl(parCtrlName), parCtrl)
-        Return result
+        Return TryCast(reItem?.FindControl(parCtrlName), parCtrl)
     End Function
 
     <Extension()> _
     Public Function FindControlInFooter(Of parCtrl As Control)(ByVal parRepeater As Repeater, parCtrlName As String) As parCtrl
         Dim reItem As RepeaterItem = (From item In parRepeater.Controls.Cast(Of RepeaterItem) Where (item.ItemType = ListItemType.Footer)).SingleOrDefault
-        Dim result As parCtrl = TryCast(reItem?.FindControl(parCtrlName), parCtrl)
-        Return result
+        Return TryCast(reItem?.FindControl(parCtrlName), parCtrl)
     End Function
 
     ''' <summary>
