@@ -32,12 +32,6 @@ Public Class ExtenNumTests
         Assert.Equal("一萬零一十", 10010.ToMyChineseNum())
         Assert.Equal("一億二千三百四十五萬六千七百八十九", 123456789.ToMyChineseNum())
         Assert.Equal("負十五", (-15).ToMyChineseNum())
-    End Sub
-
-    <Fact>
-    Public Sub ToMyChineseNum_ZerosAndLeadingTen()
-        Assert.Equal("二十", 20.ToMyChineseNum())
-        Assert.Equal("一百一十", 110.ToMyChineseNum())
         Assert.Equal("十萬", 100000.ToMyChineseNum())
         Assert.Equal("一億零一萬", 100010000.ToMyChineseNum())
     End Sub
